@@ -73,9 +73,11 @@ Public Class Form1
         Catch ex As Exception
             MessageBox.Show("Erro ao realizar a operação com o arquivo : " & ex.Message)
         Finally
-            connBanco.Close()
-            connBanco.Dispose()
-            connBanco = Nothing
+            If connBanco IsNot Nothing Then
+                connBanco.Close()
+                connBanco.Dispose()
+                connBanco = Nothing
+            End If
         End Try
 
     End Sub
