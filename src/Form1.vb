@@ -26,10 +26,8 @@ Public Class Form1
     Private Sub popularTreeView(ByVal arquivo As String)
         Dim ConnS As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + arquivo + ";User Id=admin;Password=;"
         'variaveis compostas para receber informações
-        Dim NoColuna As TreeNode = Nothing
         Dim NoTabela As TreeNode = Nothing
         Dim NoPrincipal As TreeNode = Nothing
-        Dim nomeRaiz As String = arquivo
         Dim connBanco As OleDbConnection = Nothing
         Dim nomeTabelaAnterior As String = String.Empty
         Dim nomeColuna As String = String.Empty
@@ -44,7 +42,7 @@ Public Class Form1
             'carrega nó raiz(arvore principal)
             tvwDados.Nodes.Clear()
             ' Image indexes 0, 1 and 2 pick the root, table and column icons from imgl.
-            NoPrincipal = tvwDados.Nodes.Add("Root", nomeRaiz, 0, 0)
+            NoPrincipal = tvwDados.Nodes.Add("Root", arquivo, 0, 0)
 
             'exibi um label com a quantidade de tabelas encontradas no arquivo data acima
             lblTabelas.Text = infoTabas.Rows.Count & " Tabelas no arquivo"
@@ -63,7 +61,7 @@ Public Class Form1
                 ' The third restriction limits these rows to the columns of NomeTabela.
                 For y As Integer = 0 To infoColunas.Rows.Count - 1
                     nomeColuna = infoColunas.Rows(y)("COLUMN_NAME").ToString()
-                    NoColuna = NoTabela.Nodes.Add("Column", nomeColuna, 2, 2)
+                    NoTabela.Nodes.Add("Column", nomeColuna, 2, 2)
                 Next
 
                 'exibier nó principal
